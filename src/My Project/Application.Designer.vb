@@ -1,0 +1,13 @@
+Namespace My
+    ' The start: Form1 is the main form, and the program ends when it closes.
+    Partial Friend Class MyApplication
+        Public Sub New()
+            MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
+            Me.ShutdownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
+        End Sub
+
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.Analog1.Form1
+        End Sub
+    End Class
+End Namespace
