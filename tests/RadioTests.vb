@@ -1,0 +1,92 @@
+' Read and Write through the radio stand-in, from Form1's commands as a user runs them.
+Public Class RadioTests
+
+    ' Two channels (CTCSS, DCS and OFF tones, flags), two settings, and the code 123456.
+    Private Function SampleMemory() As Byte()
+        Dim M = EmptyMemory()
+        Array.Copy(New Byte() {0, &H25, &H61, &H46, 0, &H25, &H61, &H46, &H9E, 2, &H13, &H20, &HFF, &H21}, 0, M, &H10, 14)
+        Array.Copy(New Byte() {0, 0, 0, &H40, 0, 0, 0, &H40, &HFF, &HFF, &H13, &HA0, &HFF, &H42}, 0, M, &H20, 14)
+        M(&H17E) = 1
+        M(&H134) = 2
+        M(&H130) = 3
+        Array.Copy(New Byte() {1, 2, 3, 4, 5, 6}, 0, M, &H360, 6)
+        Return M
+    End Function
+
+    Private Sub Run(ByVal Command As Button, ByVal Code As String, ByVal Message As Integer)
+        Command.FindForm().Controls.Find("TextBox1", True)(0).Text = Code
+        MsgboxLast = ""
+        RunCommand(Command)
+        Assert.Equal(LangStr(Message), MsgboxLast)
+    End Sub
+
+    <Fact>
+    Sub ReadFillsTheGridAndTheBoxesTwice()
+        Dim MemoryFile As String = Nothing
+        Dim Radio = StartRadio(SampleMemory(), MemoryFile)
+        Try
+            Dim F = OpenForm1()
+            Run(F.ButtonRead, "123456", 1418)
+            Run(F.ButtonRead, "123456", 1418)
+            Assert.Equal({466.125, "67.0", 466.125, "D023N", "ON", "ON", "OFF", "ON", "OFF", "OFF"}, Enumerable.Range(1, 10).Select(Function(c) F.DGV(c, 0).Value))
+            Assert.Equal({400.0, "OFF", 400.0, "D023I", "OFF", "OFF", "OFF", "OFF", "ON", "ON"}, Enumerable.Range(1, 10).Select(Function(c) F.DGV(c, 1).Value))
+            Assert.Equal("", F.DGV(1, 2).Value)
+            Assert.True(F.DGV(2, 2).ReadOnly)
+            Assert.Equal(2, F.ComboBox2.SelectedIndex)
+            Assert.Equal(3, F.ComboBox3.SelectedIndex)
+        Finally
+            Radio.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Sub WritePutsWhatWasReadBackByteForByte()
+        Dim MemoryFile As String = Nothing
+        Dim Radio = StartRadio(SampleMemory(), MemoryFile)
+        Try
+            Dim F = OpenForm1()
+            Run(F.ButtonRead, "123456", 1418)
+            File.WriteAllBytes(MemoryFile, EmptyMemory())
+            Run(F.ButtonWrite, "123456", 1420)
+            Assert.Equal(SampleMemory(), File.ReadAllBytes(MemoryFile))
+        Finally
+            Radio.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Sub WrongOrEmptyCodeIsRefused()
+        Dim MemoryFile As String = Nothing
+        Dim Radio = StartRadio(SampleMemory(), MemoryFile)
+        Try
+            Dim F = OpenForm1()
+            Run(F.ButtonRead, "111111", 1422)
+            Assert.Null(F.DGV(1, 0).Value)
+            Run(F.ButtonWrite, "", 1422)
+            Assert.Equal(SampleMemory(), File.ReadAllBytes(MemoryFile))
+        Finally
+            Radio.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Sub WriteSetsAndClearsTheCode()
+        Dim MemoryFile As String = Nothing
+        Dim Radio = StartRadio(EmptyMemory(), MemoryFile)
+        Try
+            Dim F = OpenForm1()
+            Run(F.ButtonRead, "", 1418)
+            F.TextBox2.Text = "654321"
+            Run(F.ButtonWrite, "", 1420)
+            Assert.Equal(New Byte() {6, 5, 4, 3, 2, 1}, File.ReadAllBytes(MemoryFile).Skip(&H360).Take(6))
+            Run(F.ButtonRead, "", 1422)
+            Run(F.ButtonRead, "654321", 1418)
+            F.TextBox2.Text = "654321"
+            Run(F.ButtonWrite, "654321", 1420)
+            Assert.Equal(EmptyMemory(), File.ReadAllBytes(MemoryFile))
+            Assert.Equal("", F.TextBox1.Text & F.TextBox2.Text)
+        Finally
+            Radio.Kill()
+        End Try
+    End Sub
+End Class
