@@ -89,4 +89,45 @@ Public Class RadioTests
             Radio.Kill()
         End Try
     End Sub
+
+    <Fact>
+    Sub EditsReachTheRadioAndReadBack()
+        Dim MemoryFile As String = Nothing
+        Dim Radio = StartRadio(SampleMemory(), MemoryFile)
+        Try
+            Dim F = OpenForm1()
+            Run(F.ButtonRead, "123456", 1418)
+            F.DGV(4, 0).Value = "88.5"
+            F.DGV(2, 0).Value = "D031I"
+            F.DGV(5, 0).Value = "OFF"
+            F.DGV(10, 0).Value = "ON"
+            F.DGV(1, 1).Value = "480"
+            F.DGV(1, 2).Value = "401.5"
+            F.ComboBox8.SelectedIndex = 1
+            F.CheckBox2.Checked = False
+            Dim Grid = String.Join("|", Enumerable.Range(0, 160).Select(Function(k) CStr(F.DGV(k Mod 10 + 1, k \ 10).Value)))
+            Run(F.ButtonWrite, "123456", 1420)
+
+            Dim M = SampleMemory()
+            Array.Copy(New Byte() {&H19, &HA0, &H75, 3, &HFF, &H61}, 0, M, &H18, 6)
+            Array.Copy(Enumerable.Repeat(CByte(&HFF), 11).ToArray(), 0, M, &H20, 11)
+            Array.Copy(New Byte() {0, 0, &H15, &H40, 0, 0, &H15, &H40, &HFF, &HFF, &HFF, &HFF, &HFF, &H8C}, 0, M, &H30, 14)
+            M(&H17E) = 0
+            M(&H12F) = 1
+            M(&H137) = 0
+            Assert.Equal(M, File.ReadAllBytes(MemoryFile))
+            Assert.True(F.DGV(2, 1).ReadOnly)
+
+            F = OpenForm1()
+            Run(F.ButtonRead, "123456", 1418)
+            Assert.Equal(Grid, String.Join("|", Enumerable.Range(0, 160).Select(Function(k) CStr(F.DGV(k Mod 10 + 1, k \ 10).Value))))
+
+            ' New, then Write, leaves every channel empty.
+            F.ButtonNew.PerformClick()
+            Run(F.ButtonWrite, "123456", 1420)
+            Assert.All(Enumerable.Range(1, 16), Sub(c) Assert.Equal(Enumerable.Repeat(CByte(&HFF), 11), File.ReadAllBytes(MemoryFile).Skip(c * 16).Take(11)))
+        Finally
+            Radio.Kill()
+        End Try
+    End Sub
 End Class

@@ -43,7 +43,7 @@ Public Class SettingsTests
         F.ComboBox8.SelectedIndex = 0
         F.CheckBox1.Checked = True
         F.ButtonNew.PerformClick()
-        Assert.Null(F.DGV(1, 3).Value)
+        Assert.Equal("", F.DGV(1, 3).Value)
         Assert.Null(F.DGV(2, 3).Value)
         Assert.Equal(4, F.DGV(0, 3).Value)
         Assert.Equal(5, F.ComboBox2.SelectedIndex)
