@@ -8,8 +8,11 @@ Public Class Form1
             ComboBox1.Items.Add(FREQSELECT(i))
         Next
         DGV.Rows.Add(CHmax)
+        ' Each row starts as an empty channel, as ReadtoLoad shows one, so that clearing it reaches
+        ' the edit handler.
         For i = 0 To CHmax - 1
             DGV(0, i).Value = i + 1
+            DGV(1, i).Value = ""
         Next
         COMStatus.Text = SaveCompotr
         ' The write header of each row WriteData sends: "W", the address high and low, 16 bytes.
