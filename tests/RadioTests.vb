@@ -61,7 +61,8 @@ Public Class RadioTests
         Try
             Dim F = OpenForm1()
             Run(F.ButtonRead, "111111", 1422)
-            Assert.Null(F.DGV(1, 0).Value)
+            Assert.Equal("", F.DGV(1, 0).Value)
+            Assert.Equal(5, F.ComboBox2.SelectedIndex)
             Run(F.ButtonWrite, "", 1422)
             Assert.Equal(SampleMemory(), File.ReadAllBytes(MemoryFile))
         Finally
