@@ -12,6 +12,7 @@ Partial Class Form2
         Me.Button1.Location = New System.Drawing.Point(100, 45)
         Me.Button1.Name = "Button1"
         Me.Button1.Text = "Start"
+        Me.Text = "Read / Write"
         Me.ClientSize = New System.Drawing.Size(284, 80)
         Me.Controls.Add(Me.ProgressBar1)
         Me.Controls.Add(Me.Button1)

@@ -16,22 +16,21 @@ Module Program
         Return Forms.Form1
     End Function
 
-    ' Starts the stand-in on a memory file holding Memory, and waits until COM1 is linked.
-    Function StartRadio(ByVal Memory As Byte(), ByRef MemoryFile As String) As Process
-        MemoryFile = Path.GetTempFileName()
+    ' Runs Job on a new main window, with the stand-in on a memory file holding Memory.
+    Sub WithRadio(ByVal Memory As Byte(), ByVal Job As Action(Of Form1, String))
+        Dim MemoryFile = Path.GetTempFileName()
         File.WriteAllBytes(MemoryFile, Memory)
         Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Radio.exe") & """ """ & MemoryFile & """")
         Info.UseShellExecute = False
         Info.RedirectStandardOutput = True
         Dim Radio = Process.Start(Info)
-        Radio.StandardOutput.ReadLine()
-        Return Radio
-    End Function
-
-    ' Runs Read or Write as a user does: the command, then Form2's button.
-    Sub RunCommand(ByVal Command As Button)
-        Command.FindForm().BeginInvoke(New Action(Sub() Forms.Form2.Button1.PerformClick()))
-        Command.PerformClick()
+        Try
+            Radio.StandardOutput.ReadLine() ' COM1 is linked
+            Job(OpenForm1(), MemoryFile)
+        Finally
+            Radio.Kill()
+            File.Delete(MemoryFile)
+        End Try
     End Sub
 
     ' A radio memory with no channels and no code.
