@@ -96,8 +96,8 @@ Public Class Form1
                 ElseIf IsNumeric(V) Then
                     Tone = CInt(Val(V) * 10)
                 End If
-                ReadData(Rrow, 10 + e.ColumnIndex) = Tone Mod &H100
-                ReadData(Rrow, 11 + e.ColumnIndex) = Tone \ &H100
+                ReadData(Rrow, 10 + e.ColumnIndex) = Tone And &HFF
+                ReadData(Rrow, 11 + e.ColumnIndex) = (Tone >> 8) And &HFF
             Case 5
                 ' One bit a channel in row 28: set for item 0.
                 If i <= 13 Then
