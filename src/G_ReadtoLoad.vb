@@ -59,10 +59,14 @@ Module G_ReadtoLoad
                 End With
 
                 'read B value
-                Ffre = Val(StrB / 100000)
+                Try
+                    Ffre = Val(StrB / 100000)
+                Catch ex As Exception
+                    Ffre = 0
+                End Try
 
                 ' Unlike the first frequency, this one is clamped into the receive range instead
-                ' of being cleared.
+                ' of being cleared, so text that is not a number shows as RxFreqMin.
                 Select Case Ffre
                     Case Is < RxFreqMin
                         Ffre = RxFreqMin

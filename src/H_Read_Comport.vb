@@ -11,6 +11,7 @@ Module H_Read_Comport
         End If
 
         If Not Connect() Then
+            Form1.SerialPort1.Close()
             GoTo L11
         End If
         F_flag = True
@@ -70,6 +71,9 @@ Module H_Read_Comport
 
         Catch ex As Exception
             MsgboxCH(LangStr(1421), 6)
+            Form2.Close()
+            Form2.Button1.Enabled = True
+            Form1.SerialPort1.Close()
         End Try
 
 ' Normal runs also pass through here, but the connect-failure message appears only when F_flag is

@@ -43,9 +43,10 @@ Module Module1_Setting
             PathLong = i
         Catch
             PathLong = i
+            If sr IsNot Nothing Then sr.Close()
         End Try
 
-        For i = 0 To PathLong
+        For i = 0 To PathLong - 1
             ' Spaces are removed first, so "Path = C:\x" becomes "Path=C:\x" and the value starts
             ' at character 6, after "path=". Only the first such line is used.
             If Mid(Replace(SetL0ng(i), " ", ""), 1, 4).ToLower = "path" Then

@@ -104,6 +104,7 @@ Module SC__Send
     '***********************************************************
     Public Function SCsend1(ByVal b() As Byte, ByVal N As Integer, ByVal DT As Long, ByVal TTN As Integer, ByVal RN As Integer, ByVal Checkss As String) As Boolean
         Runss = ""
+        Runcode = False
         With Form1.SerialPort1
 
             StartTicks = My.Computer.Clock.TickCount

@@ -2,6 +2,8 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Module Program
+    Public Radio As Process
+
     Public ReadOnly Property Forms As Analog1.My.MyProject.MyForms
         Get
             Return Analog1.My.MyProject.Forms
@@ -23,7 +25,7 @@ Module Program
         Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Radio.exe") & """ """ & MemoryFile & """")
         Info.UseShellExecute = False
         Info.RedirectStandardOutput = True
-        Dim Radio = Process.Start(Info)
+        Radio = Process.Start(Info)
         Try
             Radio.StandardOutput.ReadLine() ' COM1 is linked
             Job(OpenForm1(), MemoryFile)

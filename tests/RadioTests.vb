@@ -1,11 +1,13 @@
 ' Read and Write through the radio stand-in, from Form1's commands as a user runs them.
 Public Class RadioTests
 
-    ' Two channels (CTCSS, DCS and OFF tones, flags), two settings, and the code 123456.
+    ' Three channels (CTCSS, DCS and OFF tones, flags; the third with no transmit frequency), two
+    ' settings, and the code 123456.
     Private Function SampleMemory() As Byte()
         Dim M = EmptyMemory()
         Array.Copy(New Byte() {0, &H25, &H61, &H46, 0, &H25, &H61, &H46, &H9E, 2, &H13, &H20, &HFF, &H21}, 0, M, &H10, 14)
         Array.Copy(New Byte() {0, 0, 0, &H40, 0, 0, 0, &H40, &HFF, &HFF, &H13, &HA0, &HFF, &H42}, 0, M, &H20, 14)
+        Array.Copy(New Byte() {0, 0, &H60, &H44}, 0, M, &H40, 4)
         M(&H17E) = 1
         M(&H134) = 2
         M(&H130) = 3
@@ -13,11 +15,14 @@ Public Class RadioTests
         Return M
     End Function
 
-    ' Runs Read or Write as a user does: the code, the command, then Form2's button.
+    ' Runs Read or Write as a user does: the code, the command, Form2's button, then closing Form2.
     Private Sub Run(ByVal Command As Button, ByVal Code As String, ByVal Message As Integer)
         CType(Command.FindForm(), Form1).TextBox1.Text = Code
         MsgboxLast = ""
-        Command.FindForm().BeginInvoke(New Action(Sub() Forms.Form2.Button1.PerformClick()))
+        Command.FindForm().BeginInvoke(New Action(Sub()
+                                                      Forms.Form2.Button1.PerformClick()
+                                                      If Forms.Form2.Visible Then Forms.Form2.Close()
+                                                  End Sub))
         Command.PerformClick()
         Assert.Equal(LangStr(Message), MsgboxLast)
     End Sub
@@ -32,8 +37,13 @@ Public Class RadioTests
                 Assert.Equal({400.0, "OFF", 400.0, "D023I", "OFF", "OFF", "OFF", "OFF", "ON", "ON"}, Enumerable.Range(1, 10).Select(Function(c) F.DGV(c, 1).Value))
                 Assert.Equal("", F.DGV(1, 2).Value)
                 Assert.True(F.DGV(2, 2).ReadOnly)
+                Assert.Equal({446.0, "OFF", 400.0}, Enumerable.Range(1, 3).Select(Function(c) F.DGV(c, 3).Value))
                 Assert.Equal(2, F.ComboBox2.SelectedIndex)
                 Assert.Equal(3, F.ComboBox3.SelectedIndex)
+
+                ' A radio that stops answering is not connected, though the last Read went well.
+                Process.Start("kill", "-STOP " & Radio.Id).WaitForExit()
+                Run(F.ButtonRead, "123456", 1417)
             End Sub)
     End Sub
 
