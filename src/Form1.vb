@@ -14,7 +14,7 @@ Public Class Form1
             DGV(0, i).Value = i + 1
             DGV(1, i).Value = ""
         Next
-        COMStatus.Text = SaveCompotr
+        COMStatus.Text = SaveComport
         ' The write header of each row WriteData sends: "W", the address high and low, 16 bytes.
         For r = 5 To 68
             ReadData(r, 0) = &H57

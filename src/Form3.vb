@@ -8,7 +8,7 @@ Public Class Form3
     Private Sub Port_Click(sender As Object, e As EventArgs)
         ActivePortButton = sender
         Form1.COMStatus.Text = ActivePortButton.Text
-        SaveCompotr = ActivePortButton.Text
+        SaveComport = ActivePortButton.Text
         Close()
     End Sub
 End Class

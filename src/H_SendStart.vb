@@ -37,7 +37,7 @@ Module H_SendStart
             CopyReadData(4, 2) = &H60
             CopyReadData(4, 3) = &H10
 
-            passwork = StrF
+            PassWord = StrF
             Dim MIMA As String = Form1.TextBox1.Text
             ' The entered code passes if it equals SuperKey or the code read from the radio.
             Select Case MIMA

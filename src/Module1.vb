@@ -11,9 +11,9 @@ Module Module1
     Public WriteBuf(3, 7) As Byte
     Public ComD(3) As Integer
     Public Runcode As Boolean
-    Public Foem2Cancel As Boolean
+    Public Form2Cancel As Boolean
     Public PassWordFlag As Boolean
-    Public passwork As String
+    Public PassWord As String
     ' The maker's master code is not known: nothing typed in TextBox1 equals this.
     Public Const SuperKey As String = vbNullChar
     Public Forminit As Boolean

@@ -7,7 +7,7 @@ Module Module1_Setting
 
     Public PathLong As Int16 ' ('路径长
     Public DatFirstName As String ' ('初始名字
-    Public SaveCompotr As String ' ('COMport
+    Public SaveComport As String ' ('COMport
 
     Public RxFreqMax As Integer
     Public RxFreqMin As Integer
@@ -110,7 +110,7 @@ Module Module1_Setting
 
             End If
             If Mid(str, 1, 9).ToLower = "radioname" Then DatFirstName = Mid(str, 11, Len(str) - 10)
-            If Mid(str, 1, 7).ToLower = "comport" Then SaveCompotr = Mid(str, 9, Len(str) - 8)
+            If Mid(str, 1, 7).ToLower = "comport" Then SaveComport = Mid(str, 9, Len(str) - 8)
         Next
 
         ItemN = 0
@@ -164,7 +164,7 @@ Module Module1_Setting
 
         If LangFlag = True Then SetLang(0) = "Language = Chinese" Else SetLang(0) = "Language = English"
 
-        SetLang(1) = "Comport = " + SaveCompotr
+        SetLang(1) = "Comport = " + SaveComport
 
         ' FileLong - 2 is the last real line, so the Nothing entry is not written.
         For T0 = 0 To FileLong - 2

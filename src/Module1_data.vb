@@ -100,7 +100,7 @@ Module SC_Command
 
 End Module
 
-Module SC__Send
+Module SC_Send
     '***********************************************************
     Public Function SCsend1(ByVal b() As Byte, ByVal N As Integer, ByVal DT As Long, ByVal TTN As Integer, ByVal RN As Integer, ByVal Checkss As String) As Boolean
         Runss = ""
@@ -284,9 +284,9 @@ Module ConversionHelpers
         CurrentInterval = CLng([Interval] * 10000)
 
         Do While Date.Now.Ticks - dt.Ticks < CurrentInterval
-            ' DoEvents keeps the UI running during the wait, and Foem2Cancel ends the wait early.
+            ' DoEvents keeps the UI running during the wait, and Form2Cancel ends the wait early.
             Application.DoEvents()
-            If Foem2Cancel Then Exit Sub
+            If Form2Cancel Then Exit Sub
         Loop
     End Sub
 

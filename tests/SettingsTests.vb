@@ -14,7 +14,7 @@ Public Class SettingsTests
             Assert.Equal(16, F.DGV(0, 15).Value)
             Assert.Equal("COM1", F.COMStatus.Text)
             Assert.Equal("PROGRGS", HANDSRT)
-            SaveCompotr = "COM7"
+            SaveComport = "COM7"
             F.Close()
             Assert.Equal(Shipped.Replace("Comport = COM1", "Comport = COM7"), File.ReadAllText(IniFile))
         Finally
