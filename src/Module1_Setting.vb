@@ -5,19 +5,19 @@ Module Module1_Setting
     Public HANDSRT As String
     Public ChannelCount As Integer
 
-    Public PathLong As Int16 ' ('路径长
-    Public DatFirstName As String ' ('初始名字
-    Public SaveComport As String ' ('COMport
+    Public PathLong As Int16 ' 路径长
+    Public DatFirstName As String ' 初始名字
+    Public SaveComport As String ' COMport
 
     Public RxFreqMax As Integer
     Public RxFreqMin As Integer
     Public Com1Max As Integer
 
     Public FileLong As Integer
-    Dim SetL0ng(100) As String
+    Dim PathLines(100) As String
     Public ReadOrWrite As String
 
-    Public FREQSELECT(100) As String ' ('设置的频率
+    Public FREQSELECT(100) As String ' 设置的频率
     Public SetRXFQMax(100) As Integer
     Public SetRXFQMin(100) As Integer
 
@@ -26,19 +26,19 @@ Module Module1_Setting
     Public CB1Flag As Boolean = False '有效
 
     Public Sub LOADPATHL()
-        Dim SetSex0 As String
+        Dim FilePath As String
         Dim i As Integer
         ' Each path line is read until ReadLine returns Nothing, so PathLong ends one past the
         ' last real line, or at the line reached when reading stopped.
-        SetSex0 = Application.StartupPath + "\LRT.log"
+        FilePath = Application.StartupPath + "\LRT.log"
         Dim sr As StreamReader
         Try
-            sr = New StreamReader(SetSex0)
+            sr = New StreamReader(FilePath)
             i = 0
             Do
-                SetL0ng(i) = sr.ReadLine()
+                PathLines(i) = sr.ReadLine()
                 i = i + 1
-            Loop Until SetL0ng(i - 1) Is Nothing
+            Loop Until PathLines(i - 1) Is Nothing
             sr.Close()
             PathLong = i
         Catch
@@ -49,28 +49,27 @@ Module Module1_Setting
         For i = 0 To PathLong - 1
             ' Spaces are removed first, so "Path = C:\x" becomes "Path=C:\x" and the value starts
             ' at character 6, after "path=". Only the first such line is used.
-            If Mid(Replace(SetL0ng(i), " ", ""), 1, 4).ToLower = "path" Then
-                PathLoad = Mid(Replace(SetL0ng(i), " ", ""), 6, Len(Replace(SetL0ng(i), " ", "")) - 5)
+            If Mid(Replace(PathLines(i), " ", ""), 1, 4).ToLower = "path" Then
+                PathLoad = Mid(Replace(PathLines(i), " ", ""), 6, Len(Replace(PathLines(i), " ", "")) - 5)
                 Exit For
             End If
         Next
     End Sub
     '********************************************************
     Public Sub Language_set1()
-        Dim SetSex0 As String, SetExit As String
+        Dim FilePath As String, SetExit As String
         Dim T0 As Integer, T1 As Integer
-        Dim str As String, strleft As String, IT As Integer
+        Dim str As String, IT As Integer
         Dim ItemN As Integer
-        Dim ppp(100) As String, pp0(100) As String, pp1(100) As String
 
         Dim tempV, tempN As Integer
 
 
-        SetSex0 = Application.StartupPath + "\Setting.ini"
+        FilePath = Application.StartupPath + "\Setting.ini"
 
         Dim sr As StreamReader
         Try
-            sr = New StreamReader(SetSex0)
+            sr = New StreamReader(FilePath)
             T0 = 0
             Do
                 SetLang(T0) = sr.ReadLine()
@@ -115,7 +114,6 @@ Module Module1_Setting
 
         ItemN = 0
         For T0 = tempV To tempN
-            strleft = Replace(SetLang(T0), " ", "")
             str = Replace(SetLang(T0), " ", "")
             IT = InStr(1, str, "=")
 
@@ -146,7 +144,6 @@ Module Module1_Setting
             If Mid(str, 1, 7).ToUpper = "CHANNEL" Then CHmax = Val(Mid(str, 9, Len(str) - 8))
 
 
-            Dim strlow As String = Mid(Replace(SetLang(T1), " ", ""), 1, 13).ToLower
             If Mid(str, 1, 13).ToLower = "communication" Then
                 ' Takes up to 21 characters after "communication=".
                 HANDSRT = Mid(str, 15, 21) '获取握手
@@ -157,10 +154,10 @@ Module Module1_Setting
     '************************************************************
     Public Sub Language_set2()
         Dim T0 As Integer
-        Dim SetSex0 As String
+        Dim FilePath As String
 
-        SetSex0 = Application.StartupPath + "\Setting.ini"
-        Dim sr As New StreamWriter(SetSex0)
+        FilePath = Application.StartupPath + "\Setting.ini"
+        Dim sr As New StreamWriter(FilePath)
 
         If LangFlag = True Then SetLang(0) = "Language = Chinese" Else SetLang(0) = "Language = English"
 
