@@ -3,8 +3,7 @@ Module H_Read_Comport
     ''' RorW True reads from the radio and False writes to it.
     ''' </summary>
     Public Sub Read_Comport(ByVal RorW As Boolean)
-        Dim T_flag As Boolean = True
-        Dim F_flag As Boolean = False
+        Dim Connected As Boolean = False
         If COMopen(True) = False Then
             Form3.ShowDialog()
             Exit Sub
@@ -14,7 +13,7 @@ Module H_Read_Comport
             Form1.SerialPort1.Close()
             GoTo L11
         End If
-        F_flag = True
+        Connected = True
 
         SendStart()
         ' A wrong code closes the port and ends here, before any data is sent or read.
@@ -26,7 +25,7 @@ Module H_Read_Comport
                 Form2.Button1.Enabled = True
                 Form2.Button1.Focus()
                 Exit Sub
-            Case T_flag
+            Case True
 
         End Select
 
@@ -45,7 +44,7 @@ Module H_Read_Comport
                     End If
                     Form2.Close()
 
-                Case T_flag
+                Case True
                     ' The read goes into CopyReadData first and is copied into ReadData only after
                     ' every block succeeds, so a failed read leaves the loaded data untouched.
                     If ReadFQData(0, 15) = True Then
@@ -76,10 +75,10 @@ Module H_Read_Comport
             Form1.SerialPort1.Close()
         End Try
 
-' Normal runs also pass through here, but the connect-failure message appears only when F_flag is
-' still False.
+' Normal runs also pass through here, but the connect-failure message appears only when
+' Connected is still False.
 L11:
-        If F_flag = False Then
+        If Connected = False Then
             MsgboxCH(LangStr(1417), 6)
             Form2.Button1.Enabled = True
         End If
