@@ -7,7 +7,7 @@ Module G_ReadtoLoad
         Dim Rrow As Integer
         Dim StrA, StrB, StrF As String
         Dim Ffre As Double
-        Dim fDREF, fREFS, fTSQL As String
+        Dim fREFS, fTSQL As String
         Dim CRAX As Integer
         Dim PttN As Integer
         Dim CRAZED, SCANADD, AWDEN, bisi, REVTONE As Integer
@@ -47,7 +47,6 @@ Module G_ReadtoLoad
                 Form1.DGV(1, i).Value = ""
                 DGV_Clear(i)
             Else
-                fDREF = Format(Ffre, "000.00000")
                 Form1.DGV(1, i).Value = Ffre
                 With Form1
                     For x = 2 To .DGV.Columns.Count - 1
@@ -74,8 +73,6 @@ Module G_ReadtoLoad
                         Ffre = RxFreqMax
                     Case Else
                 End Select
-
-                fDREF = Format(Ffre, "000.00000")
 
                 Form1.DGV(3, i).Value = Ffre
 
@@ -189,9 +186,9 @@ Module G_ReadtoLoad
             Else
                 StrF = ""
                 For i = 12 To 14
-                    StrF = StrF & MCodeREAD(ReadData(27, i))
+                    StrF = StrF & MCodeREAD(ReadData(RDM, i))
                 Next
-                .TextBox1.Text = (StrF)
+                .TextBox1.Text = StrF
             End If
 
             'read sqlLEVEL

@@ -4,12 +4,8 @@ Module H_Connect
         TimeOut = 15
 
         ' The handshake must be acknowledged with 06. On failure, only Runss is set here.
-        If SCsend1(ProgramHeader, 7, TimeOut, 300, 1, "06") = False Then
+        If SCsend1(ProgramHeader, ProgramHeaderLength, TimeOut, 300, 1, "06") = False Then
             Runss = "握手命令失败 <" & LastReceivedText
-        Else
-        End If
-
-        If (Runcode = False) Then
         End If
 
         Return Runcode

@@ -14,12 +14,12 @@ Module H_WriteData
         End If
 
         For i = L1 To L2
-            For j = 0 To 19
+            For j = 0 To PLen - 1
                 T_ASK1(j) = ReadData(i, j)
             Next
             ' Row 6, the first channel, is kept in LastSentText.
             If i = 6 Then
-                LastSentText = Array_string(T_ASK1, 0, 19)
+                LastSentText = Array_string(T_ASK1, 0, PLen - 1)
             End If
             ' For an empty channel, bytes 7-14 are sent as 0xFF. This changes only the outgoing
             ' copy, not ReadData.
@@ -29,7 +29,7 @@ Module H_WriteData
                 Next
             End If
 
-            Runcode = SCsend1(T_ASK1, 20, 15, 50, 1, "06")
+            Runcode = SCsend1(T_ASK1, PLen, 15, 50, 1, "06")
             If Runcode = False Then
                 Return False
             End If
