@@ -33,32 +33,32 @@ Module SC_Command
         ' The wait for a read is set before the command buffers are filled.
         Uart.TIMEREAD = 400000
 
-        Dim strtemp, str2, str3, str4, str5, str6, str8 As String
+        Dim str1, str2, str3, str4, str5, str6, str7 As String
 
-        Dim Tx, TTT() As String
+        Dim Tx, Chars() As String
 
         Dim T1 As Integer
 
 
         Dim SC108 As String = "F22GRAM"
 
-        ReDim TTT(6)
+        ReDim Chars(6)
         For T1 = 0 To 6
-            TTT(T1) = Mid(SC108, T1 + 1, 1)
+            Chars(T1) = Mid(SC108, T1 + 1, 1)
         Next
 
         ' Each character is turned into its ASCII code in hex, for example "F" is 70, which gives
         ' "46". Every character here gives two hex digits, as StrData requires.
-        strtemp = Hex(Asc(TTT(0)))
-        str2 = Hex(Asc(TTT(1)))
-        str3 = Hex(Asc(TTT(2)))
-        str4 = Hex(Asc(TTT(3)))
-        str5 = Hex(Asc(TTT(4)))
-        str6 = Hex(Asc(TTT(5)))
-        str8 = Hex(Asc(TTT(6)))
+        str1 = Hex(Asc(Chars(0)))
+        str2 = Hex(Asc(Chars(1)))
+        str3 = Hex(Asc(Chars(2)))
+        str4 = Hex(Asc(Chars(3)))
+        str5 = Hex(Asc(Chars(4)))
+        str6 = Hex(Asc(Chars(5)))
+        str7 = Hex(Asc(Chars(6)))
 
-        Tx = Trim("02" + Space(1) + strtemp + Space(1) + str2 + Space(1) + str3 + Space(1) + _
-                           str4 + Space(1) + str5 + Space(1) + str6 + Space(1) + str8)
+        Tx = Trim("02" + Space(1) + str1 + Space(1) + str2 + Space(1) + str3 + Space(1) + _
+                           str4 + Space(1) + str5 + Space(1) + str6 + Space(1) + str7)
 
 
         ' Slots 1 to 3 of WriteBuf hold the handshake frame, the "02" frame and the "06" frame.
@@ -200,28 +200,28 @@ Module Uart
     Public Sub Get_PortName()
 
         Dim comportss() As String
-        Dim ppp As RadioButton
+        Dim PortButton As RadioButton
 
         ' Every control in GroupBox1 must be a RadioButton, or the For Each cast fails. All
         ' buttons are disabled first, and only ports that really open are enabled again.
-        For Each ppp In Form3.GroupBox1.Controls
-            ppp.Enabled = False
+        For Each PortButton In Form3.GroupBox1.Controls
+            PortButton.Enabled = False
         Next
         comportss = IO.Ports.SerialPort.GetPortNames()
         For Each ss As String In comportss
-            For Each ppp In Form3.GroupBox1.Controls
-                If ppp.Text = ss Then ' 遍历
+            For Each PortButton In Form3.GroupBox1.Controls
+                If PortButton.Text = ss Then ' 遍历
 
                     Try
                         ' This closes any link that is open, so a port must be reopened after the
                         ' scan.
                         If Form1.SerialPort1.IsOpen Then Form1.SerialPort1.Close()
                         Form1.SerialPort1.PortName = ss
-                        ppp.Enabled = True
+                        PortButton.Enabled = True
                         Form1.SerialPort1.Open()
                         Form1.SerialPort1.Close()
                     Catch ex As Exception
-                        ppp.Enabled = False
+                        PortButton.Enabled = False
                     End Try
 
                 End If
@@ -304,16 +304,15 @@ Module ConversionHelpers
 
     Public Function TenToEight(ByVal A As Integer) As Object
         Dim Resu As Int16
-        Dim xxx, c1, c2, c3 As Int16
-        xxx = A
+        Dim Value, c1, c2, c3 As Int16
+        Value = A
         ' Makes exactly three octal digits, so it is correct only for 0 to 511. For example, 73
         ' gives 1, 1, 1, which is "111". Str adds leading spaces, and Replace removes them.
-        c1 = xxx \ 64
-        Resu = xxx Mod 64
+        c1 = Value \ 64
+        Resu = Value Mod 64
         c2 = Resu \ 8
         c3 = Resu Mod 8
-        Dim zfc As String = Replace(Str(c1) + Str(c2) + Str(c3), " ", "")
-        Return zfc
+        Return Replace(Str(c1) + Str(c2) + Str(c3), " ", "")
     End Function
 
     Public Function DEC_to_HEX(ByVal Dec As Long) As String
