@@ -8,17 +8,13 @@ Module G_ReadtoLoad
         Dim StrA, StrB, StrF As String
         Dim Ffre As Double
         Dim fREFS, fTSQL As String
-        Dim CRAX As Integer
         Dim PttN As Integer
         Dim CRAZED, SCANADD, AWDEN, bisi, REVTONE As Integer
-        Dim GB As Byte
 
         Forminit = True
         For i = 0 To Form1.DGV.Rows.Count - 1
             ' Channel records start at ReadData row 6, so grid row 0 reads row 6.
             Rrow = i + 6
-
-            PttN = ReadData(Rrow, 17)
 
             ' The bytes are joined from byte 7 down to byte 4, so the last stored byte leads the
             ' string.
@@ -171,9 +167,6 @@ Module G_ReadtoLoad
                     'REVTONE
                     REVTONE = (PttN And &H40) \ (&H40)
                     .DGV(10, i).Value = .Column11.Items(REVTONE)
-
-                    'GB
-                    GB = (PttN And &H80) \ (&H80)
                 End With
             End If
         Next
@@ -226,8 +219,7 @@ Module G_ReadtoLoad
             End Try
 
             Try
-                CRAX = ReadData(RDP, KD6)
-                .ComboBox10.SelectedIndex = CRAX
+                .ComboBox10.SelectedIndex = ReadData(RDP, KD6)
             Catch ex As Exception
                 .ComboBox10.SelectedIndex = 0
             End Try
